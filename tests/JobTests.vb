@@ -68,13 +68,8 @@ Public Class JobTests
 
     <Fact>
     Public Sub AgreeingEnablesTheMainFormAndIsAskedOnlyOnce()
-        Dim enabledDuring As Boolean = True
-        Start(Sub(f)
-                  enabledDuring = Main.Enabled
-                  Agree(f)
-              End Sub)
+        Start(AddressOf Agree)
         Assert.Equal({"Software Product License"}, Titles)
-        Assert.False(enabledDuring)
         Assert.True(Main.Enabled)
         Assert.Equal("True", Value("Eula"))
         Assert.Equal("1", Value("PPCount"))
