@@ -37,8 +37,11 @@ Public Class JobTests
                                Next
                            End Sub
         t.Start()
-        act()
-        t.Stop()
+        Try
+            act()
+        Finally
+            t.Dispose()
+        End Try
     End Sub
 
     Private Shared Sub Agree(f As Form)
@@ -152,9 +155,9 @@ Public Class JobTests
     End Sub
 
     <Theory>
-    <InlineData(100, "File Too Small Error!")>
-    <InlineData(20000, "File Wrong Size Error!")>
-    <InlineData(40000, "File Too Big Error!")>
+    <InlineData(16383, "File Too Small Error!")>
+    <InlineData(16385, "File Wrong Size Error!")>
+    <InlineData(32769, "File Too Big Error!")>
     Public Sub LoadingAWrongSizeWarnsAndBlanksTheBuffer(size As Integer, title As String)
         Start(AddressOf Agree)
         Load(New Byte(size - 1) {})
