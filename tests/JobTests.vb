@@ -212,13 +212,15 @@ Public Class JobTests
         Ctl(Of Button)("BtnFix1").PerformClick()
         Dim saved = Path.Combine(Dir, Path.GetRandomFileName())
         Answer(Sub() Ctl(Of Button)("BtnSave").PerformClick(), Choose(saved))
-        Assert.Equal(Main.EeBuffer.Take(16384), IO.File.ReadAllBytes(saved))
-        Assert.Equal(1, Sum(IO.File.ReadAllBytes(saved), 0))
+        Dim bytes = IO.File.ReadAllBytes(saved)
+        Assert.Equal(Main.EeBuffer.Take(16384), bytes)
+        Assert.Equal(1, Sum(bytes, 0))
         Load(Half(True, 1).Concat(Half(False, 2)).ToArray())
         Ctl(Of Button)("BtnFix2").PerformClick()
         saved &= "2"
         Answer(Sub() Ctl(Of Button)("BtnSave").PerformClick(), Choose(saved))
-        Assert.Equal(Main.EeBuffer, IO.File.ReadAllBytes(saved))
-        Assert.Equal(1, Sum(IO.File.ReadAllBytes(saved), 16384))
+        bytes = IO.File.ReadAllBytes(saved)
+        Assert.Equal(Main.EeBuffer, bytes)
+        Assert.Equal(1, Sum(bytes, 16384))
     End Sub
 End Class
