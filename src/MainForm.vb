@@ -154,10 +154,12 @@ Public Class MainForm
             Catch Ex As OutOfMemoryException
                 ' Message if file is too large for buffer to handle.
                 MessageBox.Show("File too big!", "File Open Error!")
+                Exit Sub
 
             Catch Ex As Exception
                 ' Handle the error.
                 MessageBox.Show(Ex.ToString, "File Open Error!")
+                Exit Sub
             End Try
             'Allow a saveout
             BtnSave.Enabled = True
@@ -186,8 +188,9 @@ Public Class MainForm
                 Next iBuf
 
                 ' The ID is the two bytes at 16361 and 16362 of the half, in hex. Hex drops
-                ' leading zeros, so &H1 and &H34 give "134", which is padded to "0134".
-                LblID1.Text = "ID-" + Trim4Chars("0000" + Hex(EeBuffer(16361)) + Hex(EeBuffer(16362)))
+                ' leading zeros, so the second byte is padded to two digits; &H1 and &H34 give
+                ' "134", which is padded to "0134".
+                LblID1.Text = "ID-" + Trim4Chars("0000" + Hex(EeBuffer(16361)) + Hex(EeBuffer(16362)).PadLeft(2, "0"c))
                 LblID1.ForeColor = Color.Black
 
             Else 'Dual Rom File 
@@ -202,9 +205,9 @@ Public Class MainForm
                 CbDoubleRom.Enabled = False
                 Label2.ForeColor = Color.DarkGray
 
-                LblID1.Text = "ID-" + Trim4Chars("0000" + Hex(EeBuffer(16361)) + Hex(EeBuffer(16362)))
+                LblID1.Text = "ID-" + Trim4Chars("0000" + Hex(EeBuffer(16361)) + Hex(EeBuffer(16362)).PadLeft(2, "0"c))
                 LblID1.ForeColor = Color.Black
-                LblID2.Text = "ID-" + Trim4Chars("0000" + Hex(EeBuffer(32745)) + Hex(EeBuffer(32746)))
+                LblID2.Text = "ID-" + Trim4Chars("0000" + Hex(EeBuffer(32745)) + Hex(EeBuffer(32746)).PadLeft(2, "0"c))
                 LblID2.ForeColor = Color.Black
             End If
             CheckChecksum()
@@ -309,7 +312,7 @@ Public Class MainForm
             Next i
 
             BtnFix2.Enabled = True
-            LblID2.Text = "ID-" + Trim4Chars("0000" + Hex(EeBuffer(32745)) + Hex(EeBuffer(32746)))
+            LblID2.Text = "ID-" + Trim4Chars("0000" + Hex(EeBuffer(32745)) + Hex(EeBuffer(32746)).PadLeft(2, "0"c))
             LblID2.ForeColor = Color.Black
 
         Else

@@ -107,10 +107,10 @@ Public Class JobTests
         End Sub
     End Class
 
-    ' A half of 16384 bytes with ID bytes id and &H34, summing to 1 modulo 256 when good, else 2.
+    ' A half of 16384 bytes with ID bytes id and &H5, summing to 1 modulo 256 when good, else 2.
     Private Shared Function Half(good As Boolean, id As Byte) As Byte()
         Dim b = Enumerable.Range(0, 16384).Select(Function(i) CByte(i Mod 7)).ToArray()
-        b(16361) = id : b(16362) = &H34
+        b(16361) = id : b(16362) = &H5
         b(0) = CByte((513 - Sum(b, 0) + If(good, 0, 1)) Mod 256)
         Return b
     End Function
@@ -136,7 +136,7 @@ Public Class JobTests
         Dim file = Load(Half(False, 1))
         Assert.Equal({"Open 14CUX Eprom File"}, Titles)
         Assert.Equal(Path.GetFileName(file), Text("TbStatus"))
-        Assert.Equal("ID-0134", Text("LblID1"))
+        Assert.Equal("ID-0105", Text("LblID1"))
         Assert.Equal("Fix Bad Checksum", Text("BtnFix1"))
         Assert.Equal(Color.Red, Ctl(Of Button)("BtnFix1").BackColor)
         Assert.Equal("Rom2 Not Loaded", Text("BtnFix2"))
@@ -147,8 +147,8 @@ Public Class JobTests
     Public Sub LoadingTwoRomsShowsBoth()
         Start(AddressOf Agree)
         Load(Half(True, &H12).Concat(Half(False, &HAB)).ToArray())
-        Assert.Equal("ID-1234", Text("LblID1"))
-        Assert.Equal("ID-AB34", Text("LblID2"))
+        Assert.Equal("ID-1205", Text("LblID1"))
+        Assert.Equal("ID-AB05", Text("LblID2"))
         Assert.Equal("Rom1 Checksum Good", Text("BtnFix1"))
         Assert.Equal("Fix Bad Checksum", Text("BtnFix2"))
         Assert.False(Ctl(Of CheckBox)("CbDoubleRom").Enabled)
@@ -197,7 +197,7 @@ Public Class JobTests
         Dim copy = Ctl(Of CheckBox)("CbDoubleRom")
         copy.Checked = True
         Assert.Equal(rom.Concat(rom), Main.EeBuffer)
-        Assert.Equal("ID-0134", Text("LblID2"))
+        Assert.Equal("ID-0105", Text("LblID2"))
         Assert.Equal("Rom2 Checksum Good", Text("BtnFix2"))
         copy.Checked = False
         Assert.Equal(rom.Concat(Enumerable.Repeat(CByte(&HFF), 16384)), Main.EeBuffer)
