@@ -14,7 +14,7 @@ Public Class MainForm
     Public checksum1, checksum2, GoodChecksum1, GoodChecksum2 As Integer
     Private strFileName As String
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Shows the form first so that the popups and the licence dialog have a visible owner.
         Me.Show()
         CheckRegistry()
@@ -95,7 +95,7 @@ Public Class MainForm
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLoad.Click
+    Private Sub BtnLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLoad.Click
         Dim File As String
         Dim iBuf As Integer
         
@@ -300,7 +300,7 @@ Public Class MainForm
         BtnSave.BackColor = Color.Yellow
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CbDoubleRom.CheckedChanged
+    Private Sub CbDoubleRom_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CbDoubleRom.CheckedChanged
         Dim i As Integer
 
         ' The second half's ID and checksum come from the copied bytes, so the copy must finish
