@@ -308,7 +308,7 @@ Public Class MainForm
         If CbDoubleRom.Checked = True Then
             For i = 0 To 16383 Step 1
                 'Copy rom1 to rom2
-                eebuffer(i + 16384) = eebuffer(i)
+                EeBuffer(i + 16384) = EeBuffer(i)
             Next i
 
             BtnFix2.Enabled = True
@@ -318,7 +318,7 @@ Public Class MainForm
         Else
             For i = 0 To 16383 Step 1
                 'Make Rom 2 Unused
-                eebuffer(i + 16384) = &HFF
+                EeBuffer(i + 16384) = &HFF
             Next i
 
             ' Disabled before CheckChecksum so that the blank second half is not summed.
