@@ -129,7 +129,7 @@ Public Class MainForm
 
                     Next iBuf
 
-                    'Check if File too bIg and if so set buffer to 32k of 255's
+                    'Check if File too big and if so set buffer to 32k of 255's
                 ElseIf LoadBuffer.Length > 32768 Then
                     MessageBox.Show("File Too Big :( !", "File Too Big Error!")
 
@@ -196,7 +196,7 @@ Public Class MainForm
             Else 'Dual Rom File 
                 ' Copies only the first 32768 bytes. LoadBuffer is at least this long here,
                 ' because single-half files take the branch above.
-                For iBuf = 0 To 32767 Step 1 'Create bIg buffer with both loaded in
+                For iBuf = 0 To 32767 Step 1 'Create big buffer with both loaded in
                     EeBuffer(iBuf) = LoadBuffer(iBuf)
                 Next iBuf
 
